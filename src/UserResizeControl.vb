@@ -326,6 +326,7 @@ Public Class UserResizeControl
         sSKIPpathFile = IniFile_Read(Application.StartupPath & "\eSetup.ini", "eClick", "BasePath")
         sSKIPname = IniFile_Read(sSKIPpathFile & "\SuClient.ini", "0002", "141")
         Dim myWindowListener = New MyNativeWindowListener(Parent_Form, Me)
+        AddHandler Parent_Form.HandleCreated, AddressOf myWindowListener.OnHandleCreated
         ' Spread column scaling stays on only if the value read starts with "Y".
         If Not Strings.Left(sSKIPname, 1) = "Y" Then UseSpreadResize = False
         SendToBackEvent() '디자이너에서 지정한 parentControl에 SendToBack.
