@@ -22,7 +22,7 @@ Module UserResizeModule
         Return ""
     End Function
 
-    ' No window message can be sent here, so drawing is held back by suspending the layout.
+    ' Drawing is held back by suspending the layout, with no window message, so Mono runs it too.
     Public Sub SuspendDrawing(ByVal Target As Control)
         Target.SuspendLayout()
     End Sub
