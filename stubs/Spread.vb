@@ -20,8 +20,8 @@ Namespace FarPoint.Win.Spread
         Public Event ComboDropDown As EventHandler(Of EditorNotifyEventArgs)
 
         ''' <summary>
-        ''' Opens the list of the combo cell at row, column of the active sheet, as a click on the
-        ''' cell's button does, and raises ComboDropDown for it.
+        ''' Stands in for the user opening the list of the combo cell at row, column of the active
+        ''' sheet: raises ComboDropDown for it, as the grid does. No list is drawn.
         ''' </summary>
         Public Sub OpenComboList(ByVal row As Integer, ByVal column As Integer)
             RaiseEvent ComboDropDown(Me, New EditorNotifyEventArgs(row, column))
