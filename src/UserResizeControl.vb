@@ -253,7 +253,7 @@ Public Class UserResizeControl
                 Else
                     Ob.SetBounds(x, y, w, h)
                 End If
-                If TypeOf MyCtrl(index).CtrlOb Is ComboBox And TypeOf MyCtrl(index).CtrlOb Is ComboBoxEx Then
+                If TypeOf MyCtrl(index).CtrlOb Is ComboBox Or TypeOf MyCtrl(index).CtrlOb Is ComboBoxEx Then
                     MyCtrl(index).CtrlOb.Select(0, 0)
                 End If
                 Ob = Nothing
@@ -267,14 +267,14 @@ Public Class UserResizeControl
                     Continue For
                 End If
                 Dim sv As FarPoint.Win.Spread.SheetView = SprObjSV(sprIndex)
-                Dim max As Integer = sv.RowHeader.Columns.Count - 1
+                Dim max As Integer = Math.Min(sv.RowHeader.Columns.Count, sprColumnCnt_sprIndex(sprIndex).r.Length) - 1
                 Dim col As Integer
                 For col = 0 To max
-                    ' Widths scale by the width ratio only. The recorded arrays must be at least
-                    ' as long as the sheet's current column counts.
+                    ' Widths scale by the width ratio only. Columns added after the baseline was
+                    ' recorded keep their width.
                     sv.RowHeader.Columns(col).Width = (sprColumnCnt_sprIndex(sprIndex).r(col) * sender.ClientSize.Width) / myFormW
                 Next
-                max = sv.ColumnCount - 1
+                max = Math.Min(sv.ColumnCount, sprColumnCnt_sprIndex(sprIndex).c.Length) - 1
                 For col = 0 To max
                     sv.SetColumnWidth(col, (sprColumnCnt_sprIndex(sprIndex).c(col) * sender.ClientSize.Width) / myFormW)
                 Next
@@ -341,10 +341,10 @@ Public Class UserResizeControl
     Dim DebugSize As Size
     Private Sub ParentForm_Load(sender As Object, e As EventArgs)
         If Parent_Form Is Nothing Then Exit Sub
-        ' In the normal state the form is restored to its designed outer size before recording, so
+        ' In the normal state the form is restored to its designed client size before recording, so
         ' recorded bounds match the TopLevelSize baseline.
         If Not FormSize = Parent_Form.ClientSize And Me.ParentForm.WindowState = FormWindowState.Normal Then
-            Parent_Form.Size = DebugSize
+            Parent_Form.ClientSize = FormSize
         End If
         BaseSet(False)
 
@@ -586,13 +586,16 @@ Public Class UserResizeControl
         Dim cbo As FarPoint.Win.Spread.CellType.ComboBoxCellType = Nothing
         Dim sv As FarPoint.Win.Spread.SheetView = Spread.ActiveSheet
         cellW = sv.Columns(e.Column).Width
-        ' A combo type on the cell wins over one on the column. The handler relies on one of them
-        ' being a ComboBoxCellType.
+        ' A combo type on the cell wins over one on the column, then the row, then the sheet default.
         If TypeOf sv.Cells(e.Row, e.Column).CellType Is FarPoint.Win.Spread.CellType.ComboBoxCellType Then
             cbo = sv.Cells(e.Row, e.Column).CellType
         Else
             If TypeOf sv.Columns(e.Column).CellType Is FarPoint.Win.Spread.CellType.ComboBoxCellType Then
                 cbo = sv.Columns(e.Column).CellType
+            ElseIf TypeOf sv.Rows(e.Row).CellType Is FarPoint.Win.Spread.CellType.ComboBoxCellType Then
+                cbo = sv.Rows(e.Row).CellType
+            ElseIf TypeOf sv.DefaultStyle.CellType Is FarPoint.Win.Spread.CellType.ComboBoxCellType Then
+                cbo = sv.DefaultStyle.CellType
             End If
             sv = Nothing
         End If

@@ -55,7 +55,9 @@ Namespace FarPoint.Win.Spread
     Public Class SheetView
         Public ReadOnly Property Columns As New List(Of Column)
         Public ReadOnly Property RowHeader As New RowHeader
+        Public ReadOnly Property DefaultStyle As New StyleInfo
         Private ReadOnly CellTable As New Dictionary(Of Point, Cell)
+        Private ReadOnly RowTable As New Dictionary(Of Integer, Row)
 
         Public Property ColumnCount() As Integer
             Get
@@ -84,6 +86,13 @@ Namespace FarPoint.Win.Spread
                 Return CellTable(key)
             End Get
         End Property
+
+        Public ReadOnly Property Rows(ByVal row As Integer) As Row
+            Get
+                If Not RowTable.ContainsKey(row) Then RowTable(row) = New Row
+                Return RowTable(row)
+            End Get
+        End Property
     End Class
 
     Public Class RowHeader
@@ -96,6 +105,14 @@ Namespace FarPoint.Win.Spread
     End Class
 
     Public Class Cell
+        Public Property CellType As Object
+    End Class
+
+    Public Class Row
+        Public Property CellType As Object
+    End Class
+
+    Public Class StyleInfo
         Public Property CellType As Object
     End Class
 

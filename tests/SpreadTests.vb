@@ -44,10 +44,18 @@ Public Class SpreadTests
     Sub Job8_ComboListWidensToItsLongestItem()
         Dim Grid As FpSpread = NewGrid(Nothing)
         Dim ColumnType As New ComboBoxCellType With {.Items = {"A", "A list item far wider than its column"}}
+        Dim RowType As New ComboBoxCellType With {.Items = {"A row's list item far wider than its column"}}
+        Dim DefaultType As New ComboBoxCellType With {.Items = {"A sheet's list item far wider than its column"}}
         Grid.Sheets(0).Columns(1).CellType = ColumnType
+        Grid.Sheets(0).Rows(1).CellType = RowType
+        Grid.Sheets(0).DefaultStyle.CellType = DefaultType
         Using f As Form = ShowForm(New UserResizeControl With {._Spread_DropDownWidth = True}, Grid)
             Grid.OpenComboList(0, 1)
+            Grid.OpenComboList(1, 0)
+            Grid.OpenComboList(2, 0)
             Assert.Equal(TextRenderer.MeasureText(ColumnType.Items(1), Grid.Font).Width, ColumnType.ListWidth)
+            Assert.Equal(TextRenderer.MeasureText(RowType.Items(0), Grid.Font).Width, RowType.ListWidth)
+            Assert.Equal(TextRenderer.MeasureText(DefaultType.Items(0), Grid.Font).Width, DefaultType.ListWidth)
         End Using
     End Sub
 
