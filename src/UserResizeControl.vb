@@ -97,10 +97,10 @@ Public Class UserResizeControl
                         ' bounds are not.
                         If Not (Not IsDBNull(Ctrl.Tag) = True AndAlso Ctrl.Tag = "") Then
                             If Ctrl.Tag.ToString.IndexOf("-f") = -1 Then
-                                RemeberColumns(Ctrl)
+                                RememberColumns(Ctrl)
                             End If
                         Else
-                            RemeberColumns(Ctrl)
+                            RememberColumns(Ctrl)
                         End If
                     End If
                     ' Slot i is written before we know whether the control is recorded. If it is
@@ -180,7 +180,7 @@ Public Class UserResizeControl
             Next
         End If
     End Sub
-    Private Sub RemeberColumns(Ctrl As Control)
+    Private Sub RememberColumns(Ctrl As Control)
         Dim thisSpr As FarPoint.Win.Spread.FpSpread = Ctrl
         Dim x As Integer
         For x = 0 To thisSpr.Sheets.Count - 1
@@ -302,7 +302,7 @@ Public Class UserResizeControl
         sender = Nothing
     End Sub
 
-    Private Sub UserControl1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub UserResizeControl_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         Dim sSKIPpathFile As String
         Dim sSKIPname As String
