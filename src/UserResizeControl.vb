@@ -33,19 +33,19 @@ Public Class UserResizeControl
     ''' Per recorded sheet, c holds data column widths and r holds row-header column widths. The
     ''' index matches SprObjSV.
     ''' </summary>
-    Friend Structure cnt
+    Friend Structure ColumnWidths
         Dim c() As Integer
         Dim r() As Integer
     End Structure
 
-    Friend i As Integer
+    Friend MyCtrlCount As Integer
     Friend myFormW As Single
     Friend myFormH As Single
     Friend FormLoadCheck As Boolean
 
     Friend SprObjSV(0) As FarPoint.Win.Spread.SheetView
     Friend MyCtrl(0) As FormSizeControl
-    Friend sprColumnCnt_sprIndex(0) As cnt
+    Friend sprColumnWidths(0) As ColumnWidths
     Friend ResizeBool As Boolean = True
 
     ''' <summary>
@@ -66,13 +66,13 @@ Public Class UserResizeControl
     Private Sub LoadControls(FormCtrl As Control, ReLoadCheck As Boolean)
         Dim Ctrl As Control
         If ReLoadCheck = True Then
-            i = 0
+            MyCtrlCount = 0
             MyCtrl = Nothing
             ReDim MyCtrl(0)
             SprObjSV = Nothing
             ReDim SprObjSV(0)
-            sprColumnCnt_sprIndex = Nothing
-            ReDim sprColumnCnt_sprIndex(0)
+            sprColumnWidths = Nothing
+            ReDim sprColumnWidths(0)
             ReLoadCheck = False
         End If
 
@@ -103,9 +103,10 @@ Public Class UserResizeControl
                             RememberColumns(Ctrl)
                         End If
                     End If
-                    ' Slot i is written before we know whether the control is recorded. If it is
-                    ' skipped, i does not advance and the next control overwrites this slot.
-                    MyCtrl(i).CtrlOb = Ctrl
+                    ' Slot MyCtrlCount is written before we know whether the control is recorded.
+                    ' If it is skipped, MyCtrlCount does not advance and the next control
+                    ' overwrites this slot.
+                    MyCtrl(MyCtrlCount).CtrlOb = Ctrl
                     Dim Dx As Boolean = False, Dy As Boolean = False
                     Dim bw As Boolean = False
                     Dim bt As Boolean = False, bl As Boolean = False
@@ -122,7 +123,7 @@ Public Class UserResizeControl
                     ' left, top, width or height, and "-c" stops the walk into its children. Only
                     ' controls anchored exactly Left|Top are recorded.
                     Dim s As String = Ctrl.Tag & ""
-                    '### 50번째줄에서 i값을 증가시키기 전에 바로 위의 배열 길이가 i보다 1 더 길게 설정되어 있음.
+                    '### 50번째줄에서 MyCtrlCount값을 증가시키기 전에 바로 위의 배열 길이가 MyCtrlCount보다 1 더 길게 설정되어 있음.
                     If Not Ctrl.Anchor = (AnchorStyles.Left Or AnchorStyles.Top) _
                         Or Not s.IndexOf("-a") = -1 Then
                     ElseIf bw AndAlso Not TypeOf Ctrl Is FarPoint.Win.Spread.FpSpread Then
@@ -168,9 +169,9 @@ Public Class UserResizeControl
                             If s.IndexOf("-w") <> -1 OrElse bl = True Then w = 0
                         End If
 
-                        MyCtrl(i).Rec = New Rectangle(x, y, w, h)
-                        i += 1
-                        ReDim Preserve MyCtrl(i)
+                        MyCtrl(MyCtrlCount).Rec = New Rectangle(x, y, w, h)
+                        MyCtrlCount += 1
+                        ReDim Preserve MyCtrl(MyCtrlCount)
                     End If
                     ' Children are visited even when their parent was not recorded.
                     If s.IndexOf("-c") = -1 Then
@@ -189,18 +190,18 @@ Public Class UserResizeControl
             ' at the current length.
             If SprObjSV(0) IsNot Nothing Then max = SprObjSV.Length
             ReDim Preserve SprObjSV(max)
-            ReDim Preserve sprColumnCnt_sprIndex(max)
+            ReDim Preserve sprColumnWidths(max)
             SprObjSV(max) = thisSpr.Sheets(x)
             With SprObjSV(max)
                 maxX = .RowHeader.Columns.Count - 1
                 maxC = .ColumnCount - 1
-                ReDim Preserve sprColumnCnt_sprIndex(max).c(maxC)
-                ReDim Preserve sprColumnCnt_sprIndex(max).r(maxX)
+                ReDim Preserve sprColumnWidths(max).c(maxC)
+                ReDim Preserve sprColumnWidths(max).r(maxX)
                 For rowCol As Integer = 0 To maxX
-                    sprColumnCnt_sprIndex(max).r(rowCol) = .RowHeader.Columns(rowCol).Width
+                    sprColumnWidths(max).r(rowCol) = .RowHeader.Columns(rowCol).Width
                 Next
                 For col As Integer = 0 To maxC
-                    sprColumnCnt_sprIndex(max).c(col) = .GetColumnWidth(col)
+                    sprColumnWidths(max).c(col) = .GetColumnWidth(col)
                 Next
             End With
             max += 1
@@ -215,7 +216,7 @@ Public Class UserResizeControl
             ' sender must be the form, read late-bound for ClientSize. Each value scales by the
             ' client size over the baseline: X 200, baseline width 800, client width 1000 gives
             ' 250. A baseline of 0 cannot convert to Integer and throws.
-            For index = 0 To i - 1
+            For index = 0 To MyCtrlCount - 1
                 Ob = MyCtrl(index).CtrlOb
                 ReDim Rato(1)
                 '### Resize할 컨트롤의 Deltavalue(MyCtrl(index).rec.x)!=0 - X값이 지정되어 있으면 실행
@@ -267,16 +268,16 @@ Public Class UserResizeControl
                     Continue For
                 End If
                 Dim sv As FarPoint.Win.Spread.SheetView = SprObjSV(sprIndex)
-                Dim max As Integer = Math.Min(sv.RowHeader.Columns.Count, sprColumnCnt_sprIndex(sprIndex).r.Length) - 1
+                Dim max As Integer = Math.Min(sv.RowHeader.Columns.Count, sprColumnWidths(sprIndex).r.Length) - 1
                 Dim col As Integer
                 For col = 0 To max
                     ' Widths scale by the width ratio only. Columns added after the baseline was
                     ' recorded keep their width.
-                    sv.RowHeader.Columns(col).Width = (sprColumnCnt_sprIndex(sprIndex).r(col) * sender.ClientSize.Width) / myFormW
+                    sv.RowHeader.Columns(col).Width = (sprColumnWidths(sprIndex).r(col) * sender.ClientSize.Width) / myFormW
                 Next
-                max = Math.Min(sv.ColumnCount, sprColumnCnt_sprIndex(sprIndex).c.Length) - 1
+                max = Math.Min(sv.ColumnCount, sprColumnWidths(sprIndex).c.Length) - 1
                 For col = 0 To max
-                    sv.SetColumnWidth(col, (sprColumnCnt_sprIndex(sprIndex).c(col) * sender.ClientSize.Width) / myFormW)
+                    sv.SetColumnWidth(col, (sprColumnWidths(sprIndex).c(col) * sender.ClientSize.Width) / myFormW)
                 Next
                 sv = Nothing
             Next
