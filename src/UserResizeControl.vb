@@ -211,14 +211,12 @@ Public Class UserResizeControl
     Private Sub ResizeControls(sender As Object, e As EventArgs)
         Dim Ob As Object
         Dim x, y, w, h As Integer
-        Dim Rato() As Double
         If sender IsNot Nothing Then
             ' sender must be the form, read late-bound for ClientSize. Each value scales by the
             ' client size over the baseline: X 200, baseline width 800, client width 1000 gives
             ' 250. A baseline of 0 cannot convert to Integer and throws.
             For index = 0 To MyCtrlCount - 1
                 Ob = MyCtrl(index).CtrlOb
-                ReDim Rato(1)
                 '### Resize할 컨트롤의 Deltavalue(MyCtrl(index).rec.x)!=0 - X값이 지정되어 있으면 실행
                 If MyCtrl(index).Rec.X <> 0 Then
                     '###  MyCtrl(index).rec.x * MyParent(처음 로드 된 스크린).ClientSize.Width / myFormW (로드된 폼의 사이즈 길이)
@@ -339,7 +337,6 @@ Public Class UserResizeControl
 
     End Sub
     Dim FormSize As Size
-    Dim DebugSize As Size
     Private Sub ParentForm_Load(sender As Object, e As EventArgs)
         If Parent_Form Is Nothing Then Exit Sub
         ' In the normal state the form is restored to its designed client size before recording, so
@@ -384,10 +381,9 @@ Public Class UserResizeControl
     Public Property TopLevelSize() As Size
 
         Get
-            ' Each read takes the sizes from the live form. The catch covers the case where there
-            ' is no parent form yet.
+            ' Each read takes the client size from the live form. The catch covers the case where
+            ' there is no parent form yet.
             Try
-                DebugSize = Parent_Form.Size
                 FormSize = Parent_Form.ClientSize
             Catch : End Try
             Return FormSize
@@ -395,7 +391,6 @@ Public Class UserResizeControl
 
         Set(ByVal Value As Size)
             FormSize = Value
-            DebugSize = Value
             If Parent_Form IsNot Nothing Then Parent_Form.ClientSize = FormSize
             If Parent_Form IsNot Nothing Then Me.Parent = Parent_Form
         End Set
@@ -555,8 +550,7 @@ Public Class UserResizeControl
             ' With MaxLength 10, six such characters are 12 bytes and the text is cut to 5
             ' characters.
             Dim bytes As Byte() = Encoding.Default.GetBytes(sender.Text.Substring(0, index))
-            Dim byteResult As Integer = Int(bytes.Length.ToString)
-            If byteResult > max Then
+            If bytes.Length > max Then
                 MaxLengthC = True
                 sender.Text = sender.Text.Substring(0, index - 1)
                 MaxLengthC = False
