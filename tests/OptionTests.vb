@@ -9,7 +9,7 @@ Public Class OptionTests
     End Sub
 
     <Fact>
-    Sub Job5_TextIsSelectedOnEntryAndTheFirstClickReselectsItOnce()
+    Sub TextIsSelectedOnEntryAndTheFirstClickReselectsItOnce()
         Dim Box As New TextBox With {.Text = "select me"}
         Dim Rich As New RichTextBoxEx With {.Text = "rich text", .Top = 50}
         Using f As Form = ShowForm(New UserResizeControl With {._SelectAllOption = True}, Box, Rich)
@@ -34,7 +34,7 @@ Public Class OptionTests
     End Sub
 
     <Fact>
-    Sub Job6_TypedTextIsCutAtMaxLengthInBytes()
+    Sub TypedTextIsCutAtMaxLengthInBytes()
         Dim Wide As New String("가"c, 6)
         Dim Box As New TextBoxX With {.MaxLength = 10}
         Dim Other As New TextBox With {.MaxLength = 10, .Top = 50}
@@ -50,7 +50,7 @@ Public Class OptionTests
     End Sub
 
     <Fact>
-    Sub Job7_ComboListWidensToItsLongestItem()
+    Sub ComboListWidensToItsLongestItem()
         Dim Combo As New ComboBox With {.Width = 80}
         Dim Narrow As New ComboBoxEx With {.Width = 80, .Top = 50}
         Combo.Items.AddRange({"A", "An item far wider than its box"})
@@ -75,7 +75,7 @@ Public Class OptionTests
     End Sub
 
     <Fact>
-    Sub Job9_SecondControlOnAFormLosesClientResizingAndIsNamed()
+    Sub SecondControlOnAFormLosesClientResizingAndIsNamed()
         Dim Box As New TextBox With {.Text = "not selected"}
         Dim First As New UserResizeControl With {.Name = "First"}
         Dim Second As New UserResizeControl With {.Name = "Second", ._SelectAllOption = True}
@@ -105,7 +105,7 @@ Public Class OptionTests
     End Sub
 
     <Fact>
-    Sub Job11_PropertyGridSeesOnlyTheListedProperties()
+    Sub PropertyGridSeesOnlyTheListedProperties()
         Dim Resizer As New UserResizeControl
         Dim Names = TypeDescriptor.GetConverter(Resizer).GetProperties(New GridContext With {.Instance = Resizer}, Resizer, Nothing).
             Cast(Of PropertyDescriptor).Select(Function(p) p.Name).OrderBy(Function(n) n, StringComparer.Ordinal)

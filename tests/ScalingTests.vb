@@ -8,7 +8,7 @@ Public Class ScalingTests
     Private ReadOnly Designed As New Rectangle(40, 30, 100, 50)
 
     <Fact>
-    Sub Job1_ChildrenScaleWithTheForm()
+    Sub ChildrenScaleWithTheForm()
         Dim Inner As New Panel With {.Bounds = New Rectangle(10, 10, 20, 20)}
         Dim Outer As New Panel With {.Bounds = Designed}
         Outer.Controls.Add(Inner)
@@ -21,7 +21,7 @@ Public Class ScalingTests
     End Sub
 
     <Fact>
-    Sub Job2_FormOpeningMaximizedIsScaledAtOnce()
+    Sub FormOpeningMaximizedIsScaledAtOnce()
         ' With no window manager Mono maximizes nothing, so the form opens at a maximized size.
         Dim Child As New Panel With {.Bounds = Designed}
         Dim Resizer As New UserResizeControl
@@ -37,7 +37,7 @@ Public Class ScalingTests
     End Sub
 
     <Fact>
-    Sub Job4_SizeCommandRecordsTheBaselineAgain()
+    Sub SizeCommandRecordsTheBaselineAgain()
         Dim Child As New Panel With {.Bounds = Designed}
         Using f As Form = ShowForm(New UserResizeControl, Child)
             f.ClientSize = New Size(800, 600)
@@ -52,7 +52,7 @@ Public Class ScalingTests
     End Sub
 
     <Fact>
-    Sub Job10_FormIsSetUpAroundTheControl()
+    Sub FormIsSetUpAroundTheControl()
         Dim Resizer As New UserResizeControl With {.Name = "Resizer"}
         Using f As New Form With {.AutoScaleMode = AutoScaleMode.None}
             f.Controls.Add(Resizer)

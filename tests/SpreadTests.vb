@@ -11,7 +11,7 @@ Public Class SpreadTests
     End Function
 
     <Fact>
-    Sub Job3_SheetColumnsScaleWithTheFormWidth()
+    Sub SheetColumnsScaleWithTheFormWidth()
         WriteSettings("Yes")
         Dim Grid As FpSpread = NewGrid(Nothing), Fixed As FpSpread = NewGrid("-f")
         Using f As Form = ShowForm(New UserResizeControl, Grid, Fixed)
@@ -41,7 +41,7 @@ Public Class SpreadTests
     End Sub
 
     <Fact>
-    Sub Job8_ComboListWidensToItsLongestItem()
+    Sub GridComboListWidensToItsLongestItem()
         Dim Grid As FpSpread = NewGrid(Nothing)
         Dim ColumnType As New ComboBoxCellType With {.Items = {"A", "A list item far wider than its column"}}
         Dim RowType As New ComboBoxCellType With {.Items = {"A row's list item far wider than its column"}}
